@@ -1,7 +1,3 @@
-Imports System.Windows.Forms
-Imports Save_as
-Imports Xunit
-
 Public Class SaveasTests
 
     <Fact>
