@@ -6,6 +6,8 @@ Public Class Form1
 
         Dim oApplication As Object
         Dim oDocument As Object
+        ' The name becomes a file name in C:\Catia_DBWork, so it may hold no folder and no character that Windows bars there.
+        If TextBox1.Text.IndexOfAny("\/:*?""<>|".ToCharArray()) >= 0 Then Throw New ArgumentException("The name may hold none of \ / : * ? "" < > |")
         ' Attaches to a running CATIA instance; GetObject throws when none is running.
         oApplication = GetObject(, "CATIA.application")
         oDocument = oApplication.ActiveDocument

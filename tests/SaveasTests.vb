@@ -19,10 +19,10 @@ Public Class SaveasTests
         Return folder
     End Function
 
-    Private Sub ClickSaveAsWithTeil1()
+    Private Sub ClickSaveAsWith(ByVal name As String)
         Using form As New Form1()
             form.Show()
-            form.Controls("TextBox1").Text = "Teil1"
+            form.Controls("TextBox1").Text = name
             DirectCast(form.Controls("Button1"), Button).PerformClick()
         End Using
     End Sub
@@ -30,15 +30,22 @@ Public Class SaveasTests
     <Fact>
     Public Sub SaveAsRenamesNeuerKoerperAndSavesTheDocument()
         Dim folder As String = FolderWithActiveDocument("Neuer Koerper=Neuer Koerper", "Schraube=S-100")
-        ClickSaveAsWithTeil1()
+        ClickSaveAsWith("Teil1")
         Assert.Equal({"Neuer Koerper=Teil1", "Schraube=S-100"}, IO.File.ReadAllLines(IO.Path.Combine(folder, "C", "Catia_DBWork", "Teil1.CATPart")))
     End Sub
 
     <Fact>
     Public Sub SaveAsFailsAndSavesNothingWithoutNeuerKoerper()
         Dim folder As String = FolderWithActiveDocument("Schraube=S-100")
-        Assert.ThrowsAny(Of Exception)(Sub() ClickSaveAsWithTeil1())
+        Assert.ThrowsAny(Of Exception)(Sub() ClickSaveAsWith("Teil1"))
         Assert.Empty(IO.Directory.GetFiles(IO.Path.Combine(folder, "C", "Catia_DBWork")))
+    End Sub
+
+    <Fact>
+    Public Sub SaveAsFailsAndSavesNothingForANameThatLeavesTheFolder()
+        Dim folder As String = FolderWithActiveDocument("Neuer Koerper=Neuer Koerper")
+        Assert.ThrowsAny(Of Exception)(Sub() ClickSaveAsWith("..\Teil1"))
+        Assert.Empty(IO.Directory.GetFiles(IO.Path.Combine(folder, "C"), "*", IO.SearchOption.AllDirectories))
     End Sub
 
 End Class
